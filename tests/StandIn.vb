@@ -38,7 +38,9 @@ Public Module StandIn
     End Function
 
     Public Function Duty(ft As FtMscLibEx, outId As FtOutput) As Integer
-        Assert.Equal(0UI, SimGetOutputDuty(ft._FtHdl, FtDeviceID.Master, outId, Duty))
+        Dim value As Integer
+        Assert.Equal(0UI, SimGetOutputDuty(ft._FtHdl, FtDeviceID.Master, outId, value))
+        Return value
     End Function
 
     Public Sub AssertError(code As UInteger)
