@@ -224,21 +224,21 @@ uint32_t EnumComPorts(uint32_t idx, char *comstr, uint32_t len) {
 }
 
 uint32_t ftxOpenComDevice(const char *comStr, uint32_t bdr, uint32_t *ftError) {
-    int i, free = -1, d;
+    int i, slot = -1, d;
     (void)bdr;
     *ftError = FTERR_NO_ERROR;
     if (!libInit) { *ftError = ERR_LIB_NOT_INIT; return 0; }
     if (comStr == NULL || !readPorts(SELECT_ALL, NULL, comStr)) { *ftError = ERR_PORT_NOT_FOUND; return 0; }
     for (i = 0; i < MAX_DEVICES; i++) {
-        if (devices[i].hdl == 0) { if (free < 0) free = i; }
+        if (devices[i].hdl == 0) { if (slot < 0) slot = i; }
         else if (strcmp(devices[i].port, comStr) == 0) { *ftError = ERR_PORT_OPEN; return 0; }
     }
-    if (free < 0) { *ftError = ERR_NO_SLOT; return 0; }
-    memset(&devices[free], 0, sizeof devices[free]);
-    snprintf(devices[free].port, NAME_LEN, "%s", comStr);
-    for (d = 0; d < DEV_IDS; d++) resetController(&devices[free].ctrl[d]);
-    devices[free].hdl = nextHandle++;
-    return devices[free].hdl;
+    if (slot < 0) { *ftError = ERR_NO_SLOT; return 0; }
+    memset(&devices[slot], 0, sizeof devices[slot]);
+    snprintf(devices[slot].port, NAME_LEN, "%s", comStr);
+    for (d = 0; d < DEV_IDS; d++) resetController(&devices[slot].ctrl[d]);
+    devices[slot].hdl = nextHandle++;
+    return devices[slot].hdl;
 }
 
 uint32_t ftxOpenComDeviceNr(uint32_t comNr, uint32_t bdr, uint32_t *ftError) {
