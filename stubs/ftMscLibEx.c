@@ -150,6 +150,7 @@ static uint32_t controller(uint32_t hdl, int devId, int needTransfer, Device **d
 #define CONTROLLER(needTransfer) \
     Device *dev; Controller *c; \
     uint32_t err = controller(fthdl, devId, needTransfer, &dev, &c); \
+    (void)dev; (void)c; \
     if (err != FTERR_NO_ERROR) return err;
 
 static void resetController(Controller *c) {
@@ -271,7 +272,6 @@ enum { MANUFACTURER, SHORT_NAME, LONG_NAME, FIRMWARE, SERIAL, DEV_NAME, HARDWARE
 static uint32_t deviceText(uint32_t fthdl, int devId, char *buff, uint32_t maxLen, int what) {
     char text[128];
     CONTROLLER(0)
-    (void)c;
     switch (what) {
     case MANUFACTURER: snprintf(text, sizeof text, "Stand-in Controls"); break;
     case SHORT_NAME: snprintf(text, sizeof text, "SIM-%d", devId); break;
@@ -306,7 +306,6 @@ uint32_t GetRoboTxDllStr(uint32_t fthdl, int devId, char *buff, uint32_t maxLen)
 
 uint32_t GetRoboTxFwVal(uint32_t fthdl, int devId, uint32_t *version) {
     CONTROLLER(0)
-    (void)c;
     *version = firmwareOf(devId);
     return FTERR_NO_ERROR;
 }
@@ -342,7 +341,6 @@ void SetCBMotorExReached(CBMotorExReached cb) { cbMotorExReached = cb; }
 
 static uint32_t setMask(uint32_t fthdl, int devId, uint32_t mask, int kind) {
     CONTROLLER(1)
-    (void)dev;
     if (kind == 0) c->maskUni = mask & 0xFF;
     else if (kind == 1) c->maskCntIn = mask & 0xF;
     else c->maskCounter = mask & 0xF;
@@ -351,7 +349,6 @@ static uint32_t setMask(uint32_t fthdl, int devId, uint32_t mask, int kind) {
 
 static uint32_t getMask(uint32_t fthdl, int devId, uint32_t *mask, int kind) {
     CONTROLLER(1)
-    (void)dev;
     *mask = kind == 0 ? c->maskUni : kind == 1 ? c->maskCntIn : c->maskCounter;
     return FTERR_NO_ERROR;
 }
@@ -368,7 +365,6 @@ static int validDuty(int duty) { return duty >= 0 && duty <= MAX_DUTY; }
 
 uint32_t SetOutPwmValues(uint32_t fthdl, int devId, int outId, int duty) {
     CONTROLLER(1)
-    (void)dev;
     if (outId < 0 || outId >= 8 || !validDuty(duty)) return ERR_RANGE;
     if (c->isMotor[outId / 2]) return ERR_IS_MOTOR;
     c->duty[outId] = duty;
@@ -377,7 +373,7 @@ uint32_t SetOutPwmValues(uint32_t fthdl, int devId, int outId, int duty) {
 
 uint32_t SetOutMotorValues(uint32_t fthdl, int devId, int id, int duty_p, int duty_m, int brake) {
     CONTROLLER(1)
-    (void)dev; (void)brake;
+    (void)brake;
     if (id < 0 || id >= 4 || !validDuty(duty_p) || !validDuty(duty_m)) return ERR_RANGE;
     if (!c->isMotor[id]) return ERR_NOT_MOTOR;
     c->duty[2 * id] = duty_p;
@@ -387,7 +383,6 @@ uint32_t SetOutMotorValues(uint32_t fthdl, int devId, int id, int duty_p, int du
 
 uint32_t SetFtUniConfig(uint32_t fthdl, int devId, int ioId, int mode, int digital) {
     CONTROLLER(1)
-    (void)dev;
     if (ioId < 0 || ioId >= 8 || mode < 0 || mode > 255) return ERR_RANGE;
     c->uniMode[ioId] = (uint8_t)mode;
     c->uniDigital[ioId] = digital != 0;
@@ -396,7 +391,6 @@ uint32_t SetFtUniConfig(uint32_t fthdl, int devId, int ioId, int mode, int digit
 
 uint32_t SetFtCntConfig(uint32_t fthdl, int devId, int cntId, int mode) {
     CONTROLLER(1)
-    (void)dev;
     if (cntId < 0 || cntId >= 4 || mode < 0 || mode > 1) return ERR_RANGE;
     c->cntMode[cntId] = mode;
     return FTERR_NO_ERROR;
@@ -404,7 +398,6 @@ uint32_t SetFtCntConfig(uint32_t fthdl, int devId, int cntId, int mode) {
 
 uint32_t SetFtMotorConfig(uint32_t fthdl, int devId, int motorId, int status) {
     CONTROLLER(1)
-    (void)dev;
     if (motorId < 0 || motorId >= 4) return ERR_RANGE;
     c->isMotor[motorId] = status != 0;
     return FTERR_NO_ERROR;
@@ -417,7 +410,6 @@ static int uniValue(const Controller *c, int ioId) {
 
 uint32_t GetInIOValue(uint32_t fthdl, int devId, int ioId, short *value, uint32_t *overrun) {
     CONTROLLER(1)
-    (void)dev;
     if (ioId < 0 || ioId >= 8) return ERR_RANGE;
     *value = (short)uniValue(c, ioId);
     *overrun = 0;
@@ -426,7 +418,6 @@ uint32_t GetInIOValue(uint32_t fthdl, int devId, int ioId, short *value, uint32_
 
 uint32_t GetInCounterValue(uint32_t fthdl, int devId, int cntId, short *count, short *state) {
     CONTROLLER(1)
-    (void)dev;
     if (cntId < 0 || cntId >= 4) return ERR_RANGE;
     *count = (short)c->count[cntId];
     *state = (short)c->cntLevel[cntId];
@@ -435,7 +426,6 @@ uint32_t GetInCounterValue(uint32_t fthdl, int devId, int cntId, short *count, s
 
 uint32_t GetInDisplayButtonValue(uint32_t fthdl, int devId, short *left, short *right) {
     CONTROLLER(1)
-    (void)dev;
     *left = (short)c->button[0];
     *right = (short)c->button[1];
     return FTERR_NO_ERROR;
@@ -443,7 +433,6 @@ uint32_t GetInDisplayButtonValue(uint32_t fthdl, int devId, short *left, short *
 
 uint32_t StartCounterReset(uint32_t fthdl, int devId, int cntId) {
     CONTROLLER(1)
-    (void)dev;
     if (cntId < 0 || cntId >= 4) return ERR_RANGE;
     c->count[cntId] = 0;
     if (cbCounterResetted) cbCounterResetted((uint32_t)devId, (uint32_t)cntId);
@@ -460,7 +449,6 @@ static uint32_t startMotorEx(uint32_t fthdl, int devId, int mIdx, int duty, cons
                              const int *direction, int motors, int pulseCnt) {
     int i;
     CONTROLLER(1)
-    (void)dev;
     if (mIdx < 0 || mIdx >= 4 || !validDuty(duty) || pulseCnt <= 0) return ERR_RANGE;
     for (i = 0; i < motors; i++)
         if ((idx[i] != MOTOR_NOT_USED && (idx[i] < 0 || idx[i] >= 4)) || direction[i] < 0 || direction[i] > 1)
@@ -500,7 +488,6 @@ static void stopMotor(Controller *c, int m) {
 
 uint32_t StopMotorExCmd(uint32_t fthdl, int devId, int mtrId) {
     CONTROLLER(1)
-    (void)dev;
     if (mtrId < 0 || mtrId >= 4) return ERR_RANGE;
     stopMotor(c, mtrId);
     return FTERR_NO_ERROR;
@@ -509,7 +496,6 @@ uint32_t StopMotorExCmd(uint32_t fthdl, int devId, int mtrId) {
 uint32_t StopAllMotorExCmd(uint32_t fthdl, int devId) {
     int m;
     CONTROLLER(1)
-    (void)dev;
     for (m = 0; m < 4; m++) stopMotor(c, m);
     return FTERR_NO_ERROR;
 }
@@ -563,7 +549,6 @@ uint32_t SimSetDisplayButton(uint32_t fthdl, int devId, int buttonId, int presse
 
 uint32_t SimGetOutputDuty(uint32_t fthdl, int devId, int outId, int *duty) {
     CONTROLLER(0)
-    (void)dev;
     if (outId < 0 || outId >= 8) return ERR_RANGE;
     *duty = c->duty[outId];
     return FTERR_NO_ERROR;
