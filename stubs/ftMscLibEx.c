@@ -71,8 +71,8 @@ static CBCounterResetted cbCounterResetted;
 static CBMotorExReached cbMotorExReached;
 
 /* A motor command: the motors it drives (bit n = motor Mn+1) and the pulses still to count on
- * the counter of its main motor. */
-typedef struct { int active; unsigned motors; int remaining; } MotorCmd;
+ * the counter of its main motor; it runs while remaining is above 0. */
+typedef struct { unsigned motors; int remaining; } MotorCmd;
 
 typedef struct {
     int duty[8];
@@ -454,7 +454,6 @@ static uint32_t startMotorEx(uint32_t fthdl, int devId, int mIdx, int duty, cons
         if ((idx[i] != MOTOR_NOT_USED && (idx[i] < 0 || idx[i] >= 4)) || direction[i] < 0 || direction[i] > 1)
             return ERR_RANGE;
     if (!c->isMotor[mIdx]) return ERR_NOT_MOTOR;
-    c->cmd[mIdx].active = 1;
     c->cmd[mIdx].motors = 0;
     c->cmd[mIdx].remaining = pulseCnt;
     for (i = 0; i < motors; i++) {
@@ -482,7 +481,7 @@ uint32_t StartMotorExCmd4(uint32_t fthdl, int devId, int mIdx, int duty, int mdi
 static void stopMotor(Controller *c, int m) {
     int i;
     motorDuty(c, m, 0, 0);
-    c->cmd[m].active = 0;
+    c->cmd[m].remaining = 0;
     for (i = 0; i < 4; i++) c->cmd[i].motors &= ~(1u << m);
 }
 
@@ -529,10 +528,9 @@ uint32_t SimSetCounterInputLevel(uint32_t fthdl, int devId, int cntId, int level
     if (dev->transfer && cbCounterChanged && (c->maskCounter >> cntId & 1))
         cbCounterChanged((uint32_t)devId, (uint32_t)cntId, c->count[cntId], (short)c->cntMode[cntId], 0);
     /* Motor Mn counts its pulses on counter Cn. */
-    if (c->cmd[cntId].active && --c->cmd[cntId].remaining == 0) {
+    if (c->cmd[cntId].remaining > 0 && --c->cmd[cntId].remaining == 0) {
         for (i = 0; i < 4; i++)
             if (c->cmd[cntId].motors >> i & 1) motorDuty(c, i, 0, 0);
-        c->cmd[cntId].active = 0;
         if (dev->transfer && cbMotorExReached) cbMotorExReached((uint32_t)devId, (uint32_t)cntId);
     }
     return FTERR_NO_ERROR;
