@@ -50,7 +50,8 @@ Public Class FtMscLibEx
 
         Dim ftErr As UInt32 = 0
         ' Open dll if the DLL is no be open yet
-        Dim ErrCode As UInt32 = ftxGetLibErrorString(Me.ftxInitLib(), EC_LNG_CHART.EN_ENGLISH, str, 45)
+        If Me.ftxIsLibInit() <> &HE0001286UI Then ftErr = Me.ftxInitLib()
+        Dim ErrCode As UInt32 = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
 
         If ftErr <> FtError.FTERR_NO_ERROR Then
             Throw New FtMscLibException("Error constructor: Cann't open lib dll, reason= " + str.ToString)
