@@ -39,7 +39,6 @@ Public Class FtMscLibEx
     Sub New()
         ' ---------- Initialize the dll -----------
 
-        Dim strDllPath As String = dllPath
         ' The buffer capacity of 45 matches the maxLen passed to ftxGetLibErrorString, so the
         ' translated text fits the buffer.
         Dim str As New StringBuilder(45)
@@ -51,7 +50,7 @@ Public Class FtMscLibEx
         Dim ftErr As UInt32 = 0
         ' Open dll if the DLL is no be open yet
         If Me.ftxIsLibInit() <> &HE0001286UI Then ftErr = Me.ftxInitLib()
-        Dim ErrCode As UInt32 = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
 
         If ftErr <> FtError.FTERR_NO_ERROR Then
             Throw New FtMscLibException("Error constructor: Cann't open lib dll, reason= " + str.ToString)
@@ -66,11 +65,10 @@ Public Class FtMscLibEx
         Dim ftErr As UInt32
         Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
-        Dim ErrCode As UInt32
 
         ' The lib state is read once here for its error text, and then read again for the
         ' comparison below.
-        ErrCode = ftxGetLibErrorString(Me.ftxIsLibInit(), EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(Me.ftxIsLibInit(), EC_LNG_CHART.EN_ENGLISH, str, 45)
         If Me.ftxIsLibInit() = &HE0001287UI Then
             Throw New FtMscLibException("Error:OpenConnection, lib.dll is not initialized.")
         End If
@@ -84,7 +82,7 @@ Public Class FtMscLibEx
         ' The baud rate is fixed at 38400 for every port name passed in.
         fthdl = Me.ftxOpenComDevice(comDev, 38400, ftErr)
         ' handle translation errCode 
-        ErrCode = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
 
         If ftErr <> FtError.FTERR_NO_ERROR Then
             retVal = False
@@ -105,7 +103,6 @@ Public Class FtMscLibEx
         Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
         Dim ftErr As UInt32
-        Dim ErrCode As UInt32
 
         ' That a connection is open must be tested before close it
         If fthdl = 0 Then
@@ -115,7 +112,7 @@ Public Class FtMscLibEx
         ' The handle is reset to zero only after the close succeeds. On failure the handle is kept
         ' and an exception is thrown, so the close can be tried again.
         ftErr = FtMscLibExBase.ftxCloseDevice(fthdl)
-        ErrCode = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
             retVal = False
             Throw New FtMscLibException("Error:CloseConnection, " + str.ToString)
@@ -133,7 +130,6 @@ Public Class FtMscLibEx
         Dim ftErr As UInt32
         Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
-        Dim ErrCode As UInt32
 
         ' The handle check runs first, so the transfer area is never started with a handle the
         ' library rejects.
@@ -142,7 +138,7 @@ Public Class FtMscLibEx
         End If
 
         ftErr = FtMscLibExBase.ftxStartTransferArea(fthdl)
-        ErrCode = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
             retVal = False
             Throw New FtMscLibException("Error:StartTransferArea, " + str.ToString)
@@ -177,7 +173,6 @@ Public Class FtMscLibEx
         Dim ftErr As UInt32
         Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
-        Dim ErrCode As UInt32
 
         ' Without a valid handle this throws before the library stop call is made.
         If FtMscLibExBase.ftxIsHandleValid(fthdl) <> FtError.FTERR_NO_ERROR Then
@@ -186,7 +181,7 @@ Public Class FtMscLibEx
         End If
 
         ftErr = FtMscLibExBase.ftxStopTransferArea(fthdl)
-        ErrCode = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
             retVal = False
             Throw New FtMscLibException("Error:StopTransferArea, " + str.ToString)
@@ -213,7 +208,7 @@ Public Class FtMscLibEx
 
         ' The error text is limited to 40 characters even though the buffer is created with a
         ' capacity of 45.
-        Dim ErrCode As UInt32 = ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 40)
+        ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 40)
         txtInfo.AppendText(str.ToString + vbCrLf)
 
         ' USB devices
@@ -477,7 +472,7 @@ Public Class FtMscLibEx
     ''' </summary>
     Overloads Public Function EnableCBMaskUniChanged(ByVal devId As FtDeviceID, ByVal inputIndex As FtInput, ByVal enable As Boolean) As UInt32
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskUniChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskUniChanged(fthdl, devId, mask)
         ' An input outside I1 to I8 matches no case, so the mask read above is written back
         ' unchanged.
         Select Case inputIndex
@@ -541,7 +536,7 @@ Public Class FtMscLibEx
     Overloads Public Function IsCBMaskUniChangedEnabled(ByVal devId As FtDeviceID, ByVal inputIndex As FtInput) As Boolean
         Dim retVal As Boolean = False
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskUniChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskUniChanged(fthdl, devId, mask)
         Select Case inputIndex
             Case FtInput.I1
                 retVal = (mask And &H1UI) <> 0
@@ -584,7 +579,7 @@ Public Class FtMscLibEx
     ''' </summary>
     Overloads Public Function EnableCBMaskCntInChanged(ByVal devId As FtDeviceID, ByVal counterIndex As FtFastCounterInput, ByVal enable As Boolean) As UInt32
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskCntInChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskCntInChanged(fthdl, devId, mask)
         Select Case counterIndex
             Case FtFastCounterInput.C1
                 If enable Then
@@ -622,7 +617,7 @@ Public Class FtMscLibEx
     Overloads Public Function IsCBMaskCntInChangedEnabled(ByVal devId As FtDeviceID, ByVal counterIndex As FtFastCounterInput) As Boolean
         Dim retVal As Boolean = False
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskCntInChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskCntInChanged(fthdl, devId, mask)
         Select Case counterIndex
             Case FtFastCounterInput.C1
                 retVal = (mask And &H1UI) <> 0
@@ -660,7 +655,7 @@ Public Class FtMscLibEx
     ''' </summary>
     Overloads Public Function EnableCBMaskCounterChanged(ByVal devId As FtDeviceID, ByVal counterIndex As FtFastCounterInput, ByVal enable As Boolean) As UInt32
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskCounterChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskCounterChanged(fthdl, devId, mask)
         Select Case counterIndex
             Case FtFastCounterInput.C1
                 If enable Then
@@ -697,7 +692,7 @@ Public Class FtMscLibEx
     Overloads Public Function IsCBMaskCounterChangedEnabled(ByVal devId As FtDeviceID, ByVal counterIndex As FtFastCounterInput) As Boolean
         Dim retVal As Boolean = False
         Dim mask As UInt32
-        Dim val As UInt32 = FtMscLibExBase.GetCBMaskCounterChanged(fthdl, devId, mask)
+        FtMscLibExBase.GetCBMaskCounterChanged(fthdl, devId, mask)
         Select Case counterIndex
             Case FtFastCounterInput.C1
                 retVal = (mask And &H1UI) <> 0
