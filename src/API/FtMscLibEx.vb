@@ -63,7 +63,6 @@ Public Class FtMscLibEx
         ' Can not open a connection if the same connection is already open
 
         Dim ftErr As UInt32
-        Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
 
         ' The lib state is read once here for its error text, and then read again for the
@@ -85,13 +84,11 @@ Public Class FtMscLibEx
         ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
 
         If ftErr <> FtError.FTERR_NO_ERROR Then
-            retVal = False
             Throw New FtMscLibException("Error:OpenConnection, Can not connect with " + comDev + "; " + str.ToString)
 
         End If
         ' This method either returns True or throws; it never returns False.
-        retVal = True
-        Return retVal
+        Return True
 
     End Function
 
@@ -100,7 +97,6 @@ Public Class FtMscLibEx
 
         ' Close a existent connection
 
-        Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
         Dim ftErr As UInt32
 
@@ -114,21 +110,18 @@ Public Class FtMscLibEx
         ftErr = FtMscLibExBase.ftxCloseDevice(fthdl)
         ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
-            retVal = False
             Throw New FtMscLibException("Error:CloseConnection, " + str.ToString)
         End If
         ' This method either returns True or throws; it never returns False.
-        retVal = True
         fthdl = 0
 
-        Return retVal
+        Return True
 
     End Function
 
     Public Function StartTransferArea() As Boolean
 
         Dim ftErr As UInt32
-        Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
 
         ' The handle check runs first, so the transfer area is never started with a handle the
@@ -140,12 +133,8 @@ Public Class FtMscLibEx
         ftErr = FtMscLibExBase.ftxStartTransferArea(fthdl)
         ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
-            retVal = False
             Throw New FtMscLibException("Error:StartTransferArea, " + str.ToString)
         End If
-        ' The method returns True only after the transfer area has started and all six callbacks
-        ' are registered; a failure at either step throws.
-        retVal = True
 
         ' The callbacks are registered only after the transfer area has started successfully, so
         ' if the start fails no event handler is registered and no events are raised.
@@ -160,8 +149,9 @@ Public Class FtMscLibEx
             Throw ex
         End Try
 
-
-        Return retVal
+        ' The method returns True only after the transfer area has started and all six callbacks
+        ' are registered; a failure at either step throws.
+        Return True
 
     End Function
 
@@ -171,7 +161,6 @@ Public Class FtMscLibEx
     Public Function StopTransferArea() As Boolean
 
         Dim ftErr As UInt32
-        Dim retVal As Boolean = False
         Dim str As New StringBuilder(45)
 
         ' Without a valid handle this throws before the library stop call is made.
@@ -183,12 +172,10 @@ Public Class FtMscLibEx
         ftErr = FtMscLibExBase.ftxStopTransferArea(fthdl)
         ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
         If ftErr <> FtError.FTERR_NO_ERROR Then
-            retVal = False
             Throw New FtMscLibException("Error:StopTransferArea, " + str.ToString)
         End If
-        retVal = True
 
-        Return retVal
+        Return True
 
     End Function
 
