@@ -43,12 +43,8 @@ Public Class FtMscLibEx
         ' translated text fits the buffer.
         Dim str As New StringBuilder(45)
 
-        If Me.ftxIsLibInit() = &HE0001286UI Then
-
-        End If
-
         Dim ftErr As UInt32 = 0
-        ' Open dll if the DLL is no be open yet
+        ' Open the dll if it is not open yet
         If Me.ftxIsLibInit() <> &HE0001286UI Then ftErr = Me.ftxInitLib()
         ftxGetLibErrorString(ftErr, EC_LNG_CHART.EN_ENGLISH, str, 45)
 
