@@ -181,13 +181,13 @@ Namespace API
         ''' <summary>
         ''' Opens the com port by number.
         ''' </summary>
-        ''' <param name="comStr">The com string.</param>
+        ''' <param name="port">The com port number.</param>
         ''' <param name="bdr">The TBaudrate.</param>
-        ''' <param name="fthdl">The fthdl.</param>
+        ''' <param name="FTerror">The error code.</param>
         ''' <returns>if true the successful otherwise false</returns>
         ''' <remarks></remarks>
         <DllImport(dllPath, CallingConvention:=CallingConvention.Cdecl, CharSet:=CharSet.Ansi, SetLastError:=False, EntryPoint:="ftxOpenComDeviceNr")> _
-        Protected Shared Function ftxOpenComDeviceNr(ByVal comStr As UInteger, ByVal bdr As UInteger, ByRef [uint] As UInteger) As UInteger
+        Protected Shared Function ftxOpenComDeviceNr(ByVal port As UInteger, ByVal bdr As UInteger, ByRef FTerror As UInteger) As UInteger
         End Function
         'DLL_API ftxOpenComDeviceNr BOOL
 
@@ -196,11 +196,11 @@ Namespace API
         ''' </summary>
         ''' <param name="comStr">The ComStr.</param>
         ''' <param name="bdr">The Baudrate.</param>
-        ''' <param name="fthdl">The fthdl.</param>
+        ''' <param name="FTerror">The error code.</param>
         ''' <returns>If true the successful</returns>
         ''' <remarks></remarks>
         <DllImport(dllPath, CallingConvention:=CallingConvention.Cdecl, SetLastError:=False, CharSet:=CharSet.Ansi, EntryPoint:="ftxOpenComDevice")> _
-        Protected Shared Function ftxOpenComDevice(ByVal comStr As String, ByVal bdr As UInteger, ByRef [uint] As UInteger) As UInteger
+        Protected Shared Function ftxOpenComDevice(ByVal comStr As String, ByVal bdr As UInteger, ByRef FTerror As UInteger) As UInteger
         End Function
         'DLL_API ftxOpenComDevice BOOL
 
