@@ -434,7 +434,7 @@ Public Class FtMscLibEx
 
 #End Region
 
-#Region "user callback function; used to register user functions to ftdll.dll"
+#Region "user callback function; used to register user functions to ftMscLibEx.dll"
     ' use by user registration to get input changed events if the area transfer is used
     Overloads Protected Sub SetCBUniChanged(ByVal CallbackAddr As FtMscLibExBase.DelegateCBUniChanged)
         FtMscLibExBase.SetCBUniChanged(CallbackAddr)

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Namespace API
     ''' <summary>
     ''' <para>
-    ''' This class gives access to all existing ftscLibEx DLL
+    ''' This class gives access to all existing ftMscLibEx DLL
     '''  functionality.</para>
     ''' </summary>
     ''' <remarks></remarks>
