@@ -196,12 +196,12 @@ Public Class FtMscLibEx
 
         ' USB devices
         cntComPorts = ftxGetAvailableComPorts(EN_COM_PORT_TYPES.USB)
-        For ii As Integer = 0 To Convert.ToInt32(cntComPorts) - 1
+        For ii As Integer = 0 To cntComPorts - 1
             ftErr = Me.ftxIsLibInit()
 
             strIN = New StringBuilder(100)
             str = New StringBuilder(100)
-            ftErr = ftxEnumComPorts(Convert.ToUInt32(ii), strIN, 100)
+            ftErr = ftxEnumComPorts(ii, strIN, 100)
             ' Any return code below 100 is taken as success and the port name is printed; any
             ' other code is translated to English text and printed instead.
             If ftErr < 100 Then
@@ -217,11 +217,11 @@ Public Class FtMscLibEx
 
         ' BT devices
         cntComPorts = ftxGetAvailableComPorts(EN_COM_PORT_TYPES.BT)
-        For ii As Integer = 0 To Convert.ToInt32(cntComPorts) - 1
+        For ii As Integer = 0 To cntComPorts - 1
 
             strIN = New StringBuilder(100)
             str = New StringBuilder(100)
-            ftErr = ftxEnumComPorts(Convert.ToUInt32(ii), strIN, 100)
+            ftErr = ftxEnumComPorts(ii, strIN, 100)
             ' The same rule as for USB applies here: a code below 100 means the port name in strIN
             ' is valid.
             If ftErr < 100 Then
